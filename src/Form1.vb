@@ -99,6 +99,8 @@ Public Class Form1
 
     Private Sub HandleError() Handles I2CSEvents.Error
 
+        UpdateTextBox("Error event triggered." & vbCrLf, Color.Red)
+
     End Sub
 
 
