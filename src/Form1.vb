@@ -34,9 +34,15 @@ Public Class Form1
 
         If TextBox_Interactive_Receive.Text <> "" Then
             Dim TX(0) As Byte
-            ' Base-16 parsing throws on non-hex text, or on values above FF such as "100". Nothing
-            ' here catches it.
-            TX(0) = Convert.ToByte(TextBox_Interactive_Receive.Text, 16)
+            ' Base-16 parsing throws on non-hex text, or on values above FF such as "100". That
+            ' is logged and no response is sent.
+            Try
+                TX(0) = Convert.ToByte(TextBox_Interactive_Receive.Text, 16)
+            Catch ex As Exception
+                UpdateTextBox("Receive textbox must hold a hex byte . . ." & vbCrLf, Color.Red)
+                PICkitS.Device.Reset_Control_Block()
+                Exit Sub
+            End Try
 
             Dim error_string As String = ""
 
@@ -60,8 +66,14 @@ Public Class Form1
 
         If TextBox_Interactive_Read_0.Text <> "" And TextBox_Interactive_Read_1.Text <> "" Then
             Dim TX(1) As Byte
-            TX(0) = Convert.ToByte(TextBox_Interactive_Read_0.Text, 16)
-            TX(1) = Convert.ToByte(TextBox_Interactive_Read_1.Text, 16)
+            Try
+                TX(0) = Convert.ToByte(TextBox_Interactive_Read_0.Text, 16)
+                TX(1) = Convert.ToByte(TextBox_Interactive_Read_1.Text, 16)
+            Catch ex As Exception
+                UpdateTextBox("Read textboxes must hold hex bytes . . ." & vbCrLf, Color.Red)
+                PICkitS.Device.Reset_Control_Block()
+                Exit Sub
+            End Try
 
             Dim error_string As String = ""
 
@@ -193,8 +205,15 @@ Public Class Form1
                 Dim Slave_Addr As Byte = Convert.ToByte(NumericUpDown_Slave_Addr.Value)
                 Dim Mask As Byte = &H0
 
-                Dim first_byte As Byte = Convert.ToByte(TextBox_Default_Byte_0.Text, 16)
-                Dim next_bytes As Byte = Convert.ToByte(TextBox_Default_Bytes_1_N.Text, 16)
+                Dim first_byte As Byte
+                Dim next_bytes As Byte
+                Try
+                    first_byte = Convert.ToByte(TextBox_Default_Byte_0.Text, 16)
+                    next_bytes = Convert.ToByte(TextBox_Default_Bytes_1_N.Text, 16)
+                Catch ex As Exception
+                    UpdateTextBox("Default textboxes must hold hex bytes . . ." & vbCrLf, Color.Red)
+                    Exit Sub
+                End Try
 
                 If PICkitS.I2CS.Configure_PICkitSerial_For_I2CSlave_Default_Mode(Slave_Addr, Mask, first_byte, next_bytes) = True Then
                     UpdateTextBox("PICkit Serial correctly configured for Default I2C Slave mode with slave address 0x" & _

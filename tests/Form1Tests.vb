@@ -67,11 +67,18 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub Default_Mode_With_A_Blank_Box_Leaves_The_Adapter()
+    Public Sub Default_Mode_With_A_Blank_Or_Bad_Box_Leaves_The_Adapter()
         Find(Of TextBox)("TextBox_Default_Byte_0").Text = "1"
         Find(Of RadioButton)("RadioButton_Default").Checked = True
 
         Assert.Equal(Color.Red.ToArgb(), Colour_Of("Default textboxes cannot be blank . . .").ToArgb())
+        Assert.Equal("adapter: Interactive mode, slave 0x10, mask 0x00", Last_Adapter_Line())
+
+        Find(Of TextBox)("TextBox_Default_Bytes_1_N").Text = "zz"
+        Find(Of RadioButton)("RadioButton_Interactive").Checked = True
+        Find(Of RadioButton)("RadioButton_Default").Checked = True
+
+        Assert.Equal(Color.Red.ToArgb(), Colour_Of("Default textboxes must hold hex bytes . . .").ToArgb())
         Assert.Equal("adapter: Interactive mode, slave 0x10, mask 0x00", Last_Adapter_Line())
     End Sub
 
@@ -118,6 +125,12 @@ Public Class Form1Tests
         PICkitS.I2CS.Master_Transaction("r 10 1")
         Assert.Equal("master read nothing", Last_Adapter_Line())
         Assert.Equal(Color.Red.ToArgb(), Colour_Of("Receive textbox cannot be blank . . .").ToArgb())
+
+        Find(Of TextBox)("TextBox_Interactive_Receive").Text = "100"
+        Adapter_Output.GetStringBuilder().Clear()
+        PICkitS.I2CS.Master_Transaction("r 10 1")
+        Assert.Equal("master read nothing", Last_Adapter_Line())
+        Assert.Equal(Color.Red.ToArgb(), Colour_Of("Receive textbox must hold a hex byte . . .").ToArgb())
     End Sub
 
     <Fact>
@@ -132,6 +145,12 @@ Public Class Form1Tests
         PICkitS.I2CS.Master_Transaction("w 10 00 r 2")
         Assert.Equal("master read nothing", Last_Adapter_Line())
         Assert.Equal(Color.Red.ToArgb(), Colour_Of("Read textboxes cannot be blank . . .").ToArgb())
+
+        Find(Of TextBox)("TextBox_Interactive_Read_1").Text = "zz"
+        Adapter_Output.GetStringBuilder().Clear()
+        PICkitS.I2CS.Master_Transaction("w 10 00 r 2")
+        Assert.Equal("master read nothing", Last_Adapter_Line())
+        Assert.Equal(Color.Red.ToArgb(), Colour_Of("Read textboxes must hold hex bytes . . .").ToArgb())
     End Sub
 
     <Fact>
