@@ -170,6 +170,7 @@ Public Class Form1
                 ' caret is moved to the end below after every call, each message is appended
                 ' rather than overwriting earlier output.
                 RichTextBox_Display.SelectedRtf = temporary_display_copy.SelectedRtf
+                temporary_display_copy.Dispose()
 
                 ' Must stay after the insert. The next call relies on the selection being empty
                 ' and at the end of the text.
