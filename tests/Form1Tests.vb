@@ -40,6 +40,14 @@ Public Class Form1Tests
         Return Adapter_Output.ToString().Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Last()
     End Function
 
+    ''' <summary>Fills the box, lets the master send the line and gives what the adapter printed last.</summary>
+    Private Function Answer_With(ByVal Box As String, ByVal Text As String, ByVal Line As String) As String
+        Find(Of TextBox)(Box).Text = Text
+        Adapter_Output.GetStringBuilder().Clear()
+        PICkitS.I2CS.Master_Transaction(Line)
+        Return Last_Adapter_Line()
+    End Function
+
     <Fact>
     Public Sub Start_Configures_Interactive_Mode_At_Address_10()
         Assert.Contains("configured for Interactive I2C Slave mode with slave address 0x10", Log)
@@ -116,40 +124,26 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub Master_Receive_Is_Answered_From_Its_Box()
-        Find(Of TextBox)("TextBox_Interactive_Receive").Text = "5a"
-        PICkitS.I2CS.Master_Transaction("r 10 1")
-        Assert.Equal("master read: 5a", Last_Adapter_Line())
+        Assert.Equal("master read: 5a", Answer_With("TextBox_Interactive_Receive", "5a", "r 10 1"))
         Assert.Contains("Responded with 5a", Log)
 
-        Find(Of TextBox)("TextBox_Interactive_Receive").Text = ""
-        PICkitS.I2CS.Master_Transaction("r 10 1")
-        Assert.Equal("master read nothing", Last_Adapter_Line())
+        Assert.Equal("master read nothing", Answer_With("TextBox_Interactive_Receive", "", "r 10 1"))
         Assert.Equal(Color.Red.ToArgb(), Colour_Of("Receive textbox cannot be blank . . .").ToArgb())
 
-        Find(Of TextBox)("TextBox_Interactive_Receive").Text = "100"
-        Adapter_Output.GetStringBuilder().Clear()
-        PICkitS.I2CS.Master_Transaction("r 10 1")
-        Assert.Equal("master read nothing", Last_Adapter_Line())
+        Assert.Equal("master read nothing", Answer_With("TextBox_Interactive_Receive", "100", "r 10 1"))
         Assert.Equal(Color.Red.ToArgb(), Colour_Of("Receive textbox must hold a hex byte . . .").ToArgb())
     End Sub
 
     <Fact>
     Public Sub Master_Read_Is_Answered_From_Both_Boxes()
         Find(Of TextBox)("TextBox_Interactive_Read_0").Text = "12"
-        Find(Of TextBox)("TextBox_Interactive_Read_1").Text = "34"
-        PICkitS.I2CS.Master_Transaction("w 10 00 r 2")
-        Assert.Equal("master read: 12 34", Last_Adapter_Line())
+        Assert.Equal("master read: 12 34", Answer_With("TextBox_Interactive_Read_1", "34", "w 10 00 r 2"))
         Assert.Contains("Read event triggered.", Log)
 
-        Find(Of TextBox)("TextBox_Interactive_Read_1").Text = ""
-        PICkitS.I2CS.Master_Transaction("w 10 00 r 2")
-        Assert.Equal("master read nothing", Last_Adapter_Line())
+        Assert.Equal("master read nothing", Answer_With("TextBox_Interactive_Read_1", "", "w 10 00 r 2"))
         Assert.Equal(Color.Red.ToArgb(), Colour_Of("Read textboxes cannot be blank . . .").ToArgb())
 
-        Find(Of TextBox)("TextBox_Interactive_Read_1").Text = "zz"
-        Adapter_Output.GetStringBuilder().Clear()
-        PICkitS.I2CS.Master_Transaction("w 10 00 r 2")
-        Assert.Equal("master read nothing", Last_Adapter_Line())
+        Assert.Equal("master read nothing", Answer_With("TextBox_Interactive_Read_1", "zz", "w 10 00 r 2"))
         Assert.Equal(Color.Red.ToArgb(), Colour_Of("Read textboxes must hold hex bytes . . .").ToArgb())
     End Sub
 
