@@ -98,11 +98,10 @@ Public Class Form1
         Dim i As Integer = 0
         ' Byte_Count - 1 is computed as Integer. A zero count gives -1, so the loop is skipped and
         ' an empty line is logged.
-        Dim Upper_range As Integer = Byte_Count - 1
-        For i = 0 To Upper_range
+        For i = 0 To Byte_Count - 1
             ' Bytes are printed in lower-case hex, without padding and separated by spaces. For
             ' example, 0x0A and 0xFF become "a ff ".
-            write_string = write_string + (Convert.ToString(Data(i), 16)) & " "
+            write_string = write_string + Convert.ToString(Data(i), 16) & " "
         Next
 
         UpdateTextBox(write_string & vbCrLf, Color.Blue)
